@@ -1,0 +1,312 @@
+''' <summary>
+''' State passes through cCode.sParam. On load it holds four $-separated fields: V for video
+''' filters, a flag, the current filter text and the output set name. On close it holds the chosen
+''' filter text, or an empty string.
+''' </summary>
+Public Class frmEditFilter
+    ''' <summary>
+    ''' This holds one catalogue entry per filter. The three parameter arrays are parallel and are
+    ''' sized together.
+    ''' </summary>
+    Public Structure FIlterType
+        Public sDefine As String
+        Public sDefault As String
+        Public sParams() As String
+        Public sParamsDefine() As String
+        Public sParamsDefault() As String
+    End Structure
+    Dim bFilterType As Boolean
+    Dim bNew As Boolean
+    Dim bDefine As Boolean
+    Dim bControlsActive As Boolean
+    Dim bDataUpdated As Boolean
+    Dim cParse As Parser.ClsParser
+
+    Dim u As UserStrings.clsUserStrings
+    Dim sFilterData() As FIlterType
+    Dim eControls() As TextBox
+
+    Public Sub New(cParsein As Parser.ClsParser, uin As UserStrings.clsUserStrings)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+        cParse = cParsein
+
+        u = uin
+        ' Add any initialization after the InitializeComponent() call.
+
+
+    End Sub
+    Private Sub DoInit()
+        Dim sa() As String = Split(cCode.sParam, "$")
+        bFilterType = (sa(0) = "V")
+        bNew = (sa(1) = "N")
+        Me.Text = "Filter Definition for " & sa(3) & " Output Set."
+        bDefine = False
+        bControlsActive = True
+        bbnSave.Enabled = False
+
+        DoShowFilters(sa(2))
+        ' This is cleared after reading, so closing the form without Use leaves an empty result.
+        cCode.sParam = ""
+        ' This must follow DoShowFilters, which sets bDefine only when some filter has parameters.
+        bbnDefine.Visible = bDefine
+        ' Selecting the initial item in DoShowFilters raises SelectedIndexChanged, which enables
+        ' Use. This turns it off again, so an unchanged dialog opens with Use disabled.
+        bbnSave.Enabled = False
+        bDataUpdated = False
+    End Sub
+    Private Sub DoExit()
+        Me.Close()
+    End Sub
+    Private Sub DoSave()
+        cCode.sParam = CType(lbFilters.SelectedItem, String)
+        If bControlsActive Then
+            Dim sx As String = ""
+            For X = 0 To UBound(eControls)
+
+                With eControls(X)
+                    If .Text <> "" Then
+                        ' Each pair is prepended, so parameters come out in reverse order, and
+                        ' empty boxes are left out. Text box X must belong to sParams(X).
+                        sx = sFilterData(lbFilters.SelectedIndex).sParams(X) & "=" & .Text & ":" & sx
+
+                    End If
+                End With
+
+            Next
+            If sx <> "" Then
+                ' The last character is the trailing colon. Parameters a=1 and b=2 give
+                ' "name=b=2:a=1".
+                cCode.sParam = cCode.sParam & "=" & Mid(sx, 1, Len(sx) - 1)
+            End If
+        End If
+        bbnSave.Enabled = False
+        DoExit()
+    End Sub
+    Sub DoShowFilters(ByVal sDefault As String)
+        Dim sParams() As String
+        Dim qParams() As String
+        Dim sName As String
+        Dim sList As String
+        Dim sDef As String
+        Dim Param() As String
+        Dim trimParams() As String
+        Dim sActive As String
+
+
+        ' A non-empty value is read as name=param=value:... and must contain "=". For
+        ' "eq=a=1:b=2", sActive is "eq" and trimParams is {"a=1","b=2"}.
+        If sDefault <> "" Then
+            Dim qxx As Integer = InStr(sDefault, "=")
+            trimParams = Split(Mid(sDefault, qxx + 1, Len(sDefault) - qxx), ":")
+            sActive = Mid(sDefault, 1, qxx - 1)
+
+        Else
+            ' With no current filter, sActive stays empty and the first entry is selected.
+            ReDim trimParams(1)
+            trimParams(0) = ""
+            sActive = ""
+        End If
+        If bFilterType Then
+            sName = "ffmpegvfilter"
+        Else
+            sName = "ffmpegafilter"
+        End If
+        sList = u.GetCommandStringItemsByType(sName)
+        sParams = Split(sList, ",")
+        ReDim sFilterData(UBound(sParams))
+
+        lbFilters.Items.Clear()
+        Dim qx As Integer
+        Dim index As Integer = 0
+
+        For Q As Integer = 0 To UBound(sParams)
+            With sFilterData(Q)
+                sList = u.GetCommandStringByName(sName, sParams(Q))
+                sDef = sParams(Q)
+                ' An entry reads head:default:definition\name:default:description\... The text
+                ' before the first colon is ignored, and entries without a colon are not listed.
+                qx = InStr(sList, ":")
+                If qx > 0 Then
+                    lbFilters.Items.Add(sDef)
+                    If sDef = sActive Then
+                        index = lbFilters.Items.Count - 1
+                    End If
+
+                    Dim QQ As Integer = InStr(qx + 1, sList, ":")
+                    If QQ > (qx) Then
+
+                        If QQ = (qx + 1) Then
+                            .sDefault = ""
+                        Else
+                            ' For "x:5:text", qx is 2 and QQ is 4, so the default is "5".
+                            .sDefault = Mid$(sList, qx + 1, QQ - qx - 1)
+                        End If
+
+                        Dim QR As Integer = InStr(QQ + 1, sList, "\")
+                        If QR = 0 Then
+                            .sDefine = Mid$(sList, QQ + 1, Len(sList) - QQ)
+                        Else
+
+                            .sDefine = Mid$(sList, QQ + 1, QR - QQ - 1)
+                            Param = Split(Mid$(sList, QR + 1, Len(sList) - QR), "\")
+                            bDefine = True
+                            ReDim .sParams(UBound(Param))
+                            ReDim .sParamsDefine(UBound(Param))
+                            ReDim .sParamsDefault(UBound(Param))
+                            Dim I As Integer
+                            I = 0
+                            While I <= UBound(Param)
+                                qParams = Split(Param(I), ":")
+                                ' Parameter entries with fewer than three fields leave their slots
+                                ' as Nothing.
+                                If UBound(qParams) > 1 Then
+                                    .sParams(I) = qParams(0)
+                                    .sParamsDefault(I) = qParams(1)
+                                    .sParamsDefine(I) = qParams(2)
+                                End If
+                                I = I + 1
+                            End While
+                            ' Values from the current filter text replace the catalogue defaults
+                            ' of parameters with the same name.
+                            If sDefault <> "" Then
+                                For I = 0 To UBound(trimParams)
+                                    QQ = InStr(trimParams(I), "=")
+                                    If QQ > 0 Then
+
+                                        For J As Integer = 0 To UBound(.sParams)
+                                            If Mid$(trimParams(I), 1, QQ - 1) = .sParams(J) Then
+                                                .sParamsDefault(J) = Mid$(trimParams(I), QQ + 1, Len(trimParams(I)) - QQ)
+                                                Exit For
+                                            End If
+                                        Next J
+
+                                    End If
+                                Next I
+                            End If
+                        End If
+
+                    End If
+
+                End If
+            End With
+        Next Q
+        If lbFilters.Items.Count > 0 Then
+            lbFilters.SelectedItem = lbFilters.Items(index)
+        End If
+
+    End Sub
+    Private Sub DoShowFilterItem(ByVal nItem As Integer)
+        If bControlsActive Then
+
+
+            Dim cControl As Object
+            ' ToList takes a snapshot, so controls can be removed inside the loop.
+            For Each cControl In Me.Controls.Cast(Of Control).ToList()
+                ' their tag is "MYL".
+                If cControl.tag = "MYL" Then
+                    ' remove it from the form.
+                    Me.Controls.Remove(cControl)
+                End If
+            Next
+            Dim MyLabels = Me.Controls.OfType(Of Label).Where(Function(x) x.Tag = "MYL").ToList
+            For Each cControl In MyLabels
+                cControl.Dispose()
+            Next
+        End If
+        With sFilterData(nItem)
+            If Not IsNothing(.sParams) Then
+                Dim nTop As Integer = lbFilters.Top
+                Dim nLeft As Integer = lbFilters.Left + lbFilters.Width + 5
+                ' eControls is rebuilt for each filter with the same indices as sParams, which
+                ' DoSave relies on.
+                ReDim eControls(.sParams.Count - 1)
+                For Q As Integer = 0 To .sParams.Count - 1
+
+                    Dim Question As New Label
+                    Question.Top = nTop
+                    Question.Text = .sParams(Q)
+                    Question.Left = nLeft
+                    Question.Height = 22
+                    Question.Tag = "MYL"
+                    ToolTip1.SetToolTip(Question, .sParamsDefine(Q) & " ")
+
+                    Me.Controls.Add(Question)
+                    Question.BringToFront()
+                    Dim TextBox2 As New TextBox
+                    TextBox2.Top = nTop
+                    ' Each box sits 70 px right of its label. Rows are 24 px apart, and the form
+                    ' grows to fit them.
+                    TextBox2.Left = nLeft + 70
+                    TextBox2.Height = 22
+                    TextBox2.Text = .sParamsDefault(Q)
+                    TextBox2.Tag = "MYL"
+                    ' Clicking a box, not changing its text, counts as an edit.
+                    AddHandler TextBox2.Click, AddressOf EditChange
+
+                    ToolTip1.SetToolTip(TextBox2, .sParamsDefine(Q) & " ")
+
+                    eControls(Q) = TextBox2
+                    Me.Controls.Add(TextBox2)
+                    TextBox2.BringToFront()
+                    nTop = nTop + 24
+                    bControlsActive = True
+
+                Next
+                If nTop > Me.Height Then
+                    Me.Height = nTop + lbFilters.Top + 24
+                End If
+            Else
+                ' With no parameters, DoSave returns only the filter name.
+                bControlsActive = False
+
+            End If
+        End With
+
+    End Sub
+
+    Private Sub bbnSave_Click(sender As Object, e As EventArgs) Handles bbnSave.Click
+        DoSave()
+        DoExit()
+    End Sub
+
+    Private Sub bbnCancel_Click(sender As Object, e As EventArgs) Handles bbnCancel.Click
+        cCode.sParam = ""
+        DoExit()
+    End Sub
+
+    Private Sub frmEditFilter_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        DoInit()
+    End Sub
+
+    Private Sub bbnDefine_Click(sender As Object, e As EventArgs) Handles bbnDefine.Click
+        Dim sMsg As String = sFilterData(lbFilters.SelectedIndex).sDefine
+        If sMsg = "" Then
+            sMsg = "No Definition Available for " + lbFilters.SelectedItem
+        End If
+        MsgBox(sMsg, vbOKCancel, "Definition of " + lbFilters.SelectedItem)
+
+    End Sub
+    Private Sub EditChange(sender As Object, e As EventArgs)
+        bbnSave.Enabled = True
+        bDataUpdated = True
+
+    End Sub
+
+    Private Sub lbFilters_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbFilters.SelectedIndexChanged
+        ' Confirmation is asked only when a box was clicked since the last selection.
+        If bbnSave.Enabled And bDataUpdated Then
+            Dim rx = cParse.MyMsgBox("Do You wish to Continue and Lose Changes?", CStr(4), MessageBoxButtons.OKCancel)
+            If rx = System.Windows.Forms.DialogResult.No Then
+
+                Exit Sub
+            End If
+            bDataUpdated = False
+        End If
+        DoShowFilterItem(lbFilters.SelectedIndex)
+        ' Any selection enables Use, so a filter can be chosen without editing it.
+        bbnSave.Enabled = True
+
+    End Sub
+End Class
