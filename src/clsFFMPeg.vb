@@ -83,9 +83,9 @@ Public Class clsFFMPeg
     Public ReadOnly Property StreamCount As Integer
         Get
             Try
-                ' Returns the highest 0-based index, not the count, and blank lines from the file
-                ' are included. It returns 0 both for one entry and when StreamData is unset.
-                Return UBound(StreamData)
+                ' The number of sets, the last 1-based number. A file written by SaveStreamData
+                ' has no blank lines, and 0 is returned when StreamData is unset.
+                Return UBound(StreamData) + 1
             Catch
                 Return 0
             End Try

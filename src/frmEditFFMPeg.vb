@@ -352,8 +352,9 @@ ErrorHandler:
     Private Sub DoSave()
         Dim SData As String = txtScript.Text
         MyFunction = lbFunctions.SelectedItem
-        ' RichTextBox text uses bare LF line breaks, so they are widened to CRLF before storing.
-        SData = SData.Replace(Chr(10), Chr(13) + Chr(10))
+        ' RichTextBox text may use bare LF line breaks (CRLF under Mono), so only bare ones are
+        ' widened to CRLF before storing.
+        SData = SData.Replace(Chr(13) + Chr(10), Chr(10)).Replace(Chr(10), Chr(13) + Chr(10))
         Dim sOut As String = ""
         Dim sAnal As String
         ' The selected layouts are joined with commas and "None" is dropped, so "None","A","B" is

@@ -1,0 +1,38 @@
+Public Class FilterAndPlayTests
+
+    <Fact>
+    Public Sub BuildsAFilterFromTheCatalogue()
+        NewFolder()
+        Dim fx As clsFFMPeg = Wire()
+        Dim sFilters As String = ""
+        Assert.Equal("-vf eq=brightness=0:contrast=2", Answer(Function() fx.GetFilterValue(False, True, True, "", "eq=contrast=2", "x"),
+            Dialog("Filter Definition for x", Sub(f)
+                                                  sFilters = String.Join(",", Ctl(Of ListBox)(f, "lbFilters").Items.Cast(Of String))
+                                                  Push(f, "bbnDefine")
+                                                  ' The user clicks the box, which enables Use.
+                                                  Dim tb As TextBox = f.Controls.OfType(Of TextBox).First(Function(x) x.Text = "2")
+                                                  GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tb, {EventArgs.Empty})
+                                                  Push(f, "bbnSave")
+                                              End Sub),
+            Reply("Definition of eq", "OK")))
+        Assert.Equal("eq,hflip", sFilters)
+        Assert.Equal("-vf hflip", Answer(Function() fx.GetFilterValue(False, True, True, "", "", "x"),
+            Dialog("Filter Definition", Sub(f)
+                                            Ctl(Of ListBox)(f, "lbFilters").SelectedItem = "hflip"
+                                            Push(f, "bbnSave")
+                                        End Sub)))
+        Assert.Equal("", Answer(Function() fx.GetFilterValue(False, True, True, "", "", "x"), Reply("Filter Definition", "bbnCancel")))
+    End Sub
+
+    <Fact>
+    Public Sub RunsACommandAndReportsOneThatFails()
+        NewFolder()
+        Dim cPlay As New Play.clsPlay(New Parser.ClsParser(New UserStrings.clsUserStrings()))
+        Assert.True(cPlay.CreateOutputStreamData(False, "ffmpeg -y -f lavfi -i testsrc=duration=1 -s $Size$ ok.avi"))
+        Assert.True(File.Exists("ok.avi"))
+        Assert.False(Answer(Function() cPlay.CreateOutputStreamData(True, "ffmpeg -i missing.mp4 out.avi"), Reply("Test Result", "OK")))
+        Assert.False(File.Exists("out.avi"))
+        Assert.False(Answer(Function() cPlay.CreateOutputStreamData(True, "nosuchprogram -i x"), Reply("Test Result", "OK")))
+    End Sub
+
+End Class
