@@ -496,6 +496,7 @@ BadLoad:
                 cCode.sParam = GetFilterValue & cCode.sParam
             End If
         End If
+        f.Dispose()
         f = Nothing
         Return cCode.sParam
     End Function

@@ -5,8 +5,10 @@ Public Class FilterAndPlayTests
         NewFolder()
         Dim fx As clsFFMPeg = Wire()
         Dim sFilters As String = ""
+        Dim fFilter As Form = Nothing
         Assert.Equal("-vf eq=brightness=0:contrast=2", Answer(Function() fx.GetFilterValue(False, True, True, "", "eq=contrast=2", "x"),
             Dialog("Filter Definition for x", Sub(f)
+                                                  fFilter = f
                                                   sFilters = String.Join(",", Ctl(Of ListBox)(f, "lbFilters").Items.Cast(Of String))
                                                   Push(f, "bbnDefine")
                                                   ' The user clicks the box, which enables Use.
@@ -16,6 +18,8 @@ Public Class FilterAndPlayTests
                                               End Sub),
             Reply("Definition of eq", "OK")))
         Assert.Equal("eq,hflip", sFilters)
+        ' Left to the finalizer, the dialog that owned the Help box crashes Mono at exit.
+        Assert.True(fFilter.IsDisposed)
         Assert.Equal("-vf hflip", Answer(Function() fx.GetFilterValue(False, True, True, "", "", "x"),
             Dialog("Filter Definition", Sub(f)
                                             Ctl(Of ListBox)(f, "lbFilters").SelectedItem = "hflip"
