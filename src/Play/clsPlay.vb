@@ -36,26 +36,26 @@ Namespace Play
                 sArgs = ""
             End If
 
-            Dim p As New Process
-            p.StartInfo.FileName = sProgram
-            p.StartInfo.Arguments = sArgs
-            p.StartInfo.UseShellExecute = False
-            p.StartInfo.RedirectStandardError = True
-            Try
-                p.Start()
-            Catch ex As Exception
-                If bTest Then cParse.MyMsgBox("Unable to start " & sProgram & ": " & ex.Message, "Test Result", MessageBoxButtons.OK)
-                Return False
-            End Try
-            sLines = Split(Trim(p.StandardError.ReadToEnd().Replace(vbCr, "")), vbLf)
-            p.WaitForExit()
-            CreateOutputStreamData = (p.ExitCode = 0)
-            If bTest Then
-                sMsg = sProgram & " ended with code " & p.ExitCode & "." & vbCrLf &
-                    String.Join(vbCrLf, sLines.Skip(Math.Max(0, sLines.Length - nReportLines)))
-                cParse.MyMsgBox(sMsg, "Test Result", MessageBoxButtons.OK)
-            End If
-            p.Dispose()
+            Using p As New Process
+                p.StartInfo.FileName = sProgram
+                p.StartInfo.Arguments = sArgs
+                p.StartInfo.UseShellExecute = False
+                p.StartInfo.RedirectStandardError = True
+                Try
+                    p.Start()
+                Catch ex As Exception
+                    If bTest Then cParse.MyMsgBox("Unable to start " & sProgram & ": " & ex.Message, "Test Result", MessageBoxButtons.OK)
+                    Return False
+                End Try
+                sLines = Split(Trim(p.StandardError.ReadToEnd().Replace(vbCr, "")), vbLf)
+                p.WaitForExit()
+                CreateOutputStreamData = (p.ExitCode = 0)
+                If bTest Then
+                    sMsg = sProgram & " ended with code " & p.ExitCode & "." & vbCrLf &
+                        String.Join(vbCrLf, sLines.Skip(Math.Max(0, sLines.Length - nReportLines)))
+                    cParse.MyMsgBox(sMsg, "Test Result", MessageBoxButtons.OK)
+                End If
+            End Using
         End Function
 
     End Class
