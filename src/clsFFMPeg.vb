@@ -295,14 +295,13 @@ BadLoad:
                 ' Entries with no Command, such as blank file lines, are left out, so saving
                 ' compacts them away.
                 If IsNothing(.Command) = False Then
-                    ' This also rewrites the in-memory Command, so after a save it holds the
-                    ' escape instead of line breaks. Only Command is escaped, so other fields must
-                    ' not contain tabs or line breaks or the record splits on reload.
-                    .Command = .Command.Replace(vbCrLf, "\\\")
+                    ' Only the written Command is escaped; the one in memory keeps its line
+                    ' breaks. Other fields must not contain tabs or line breaks or the record
+                    ' splits on reload.
                     s = s & .Name & vbTab &
                         .sFunction & vbTab &
                         .sType & vbTab &
-                        .Command & vbTab &
+                        .Command.Replace(vbCrLf, "\\\") & vbTab &
                         .sLocation & vbTab &
                         .OutputCmd & vbTab &
                         .AnalysisData & vbTab &
@@ -311,7 +310,8 @@ BadLoad:
             End With
         Next
         ' Drops the last character of the text, which is the final line feed of the last record.
-        s = Mid(s, 1, Len(s) - 1)
+        ' With no sets there is nothing to drop.
+        If s <> "" Then s = Mid(s, 1, Len(s) - 1)
         cCode.SaveFileStream(s, "configsets.txt")
         Return True
     End Function
@@ -630,12 +630,12 @@ BadLoad:
                     s = Mid(s3(1), Len(s4(0)) + 2, Len(s3(1)) - Len(s4(0)) + 1)
                     n = InStr(s, s2)
                     If n > 0 Then
-                        n1 = InStr(n, s, ",")
+                        ' The last pair has no comma after it, so one is added for the search.
+                        n1 = InStr(n, s & ",", ",")
                         If n1 > 0 Then
                             n2 = Len(s2) + 1
                             ' For pairs "Fast=x1,Slow=x2", picking "Fast" gives n=1, n1=8, n2=5,
-                            ' and Mid(s,6,2) returns "x1". A value is only taken when a comma
-                            ' follows it, so otherwise the label itself is used.
+                            ' and Mid(s,6,2) returns "x1".
                             s2 = Mid(s, n + n2, n1 - n - n2)
                         End If
                     End If

@@ -179,7 +179,7 @@ Public Class frmEditFFMPeg
                 edtDesc.Text = .StreamDesc
                 MyType = .StreamType
                 sLoc = .StreamLocation
-                If .StreamCommand = "" Then
+                If .StreamOutputCommand = "" Then
                     lbOutput.SelectedIndex = 0
                 Else
                     sList = Split(.StreamOutputCommand, ",")
@@ -369,6 +369,8 @@ ErrorHandler:
         ' "None" is stored as an empty string, which DoShowAnalysis maps back to index 0.
         If sAnal = "None" Then sAnal = ""
         fx.UpdateStreamItem(nStream, sOutputSet, MyFunction, MyType, sLoc, sOut, sAnal, SData, edtDesc.Text)
+        ' Once saved, the item is no longer new, so Save As is offered.
+        bNew = False
         cCode.sParam = "Update"
         bbnSave.Enabled = False
     End Sub

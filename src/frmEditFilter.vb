@@ -95,9 +95,11 @@ Public Class frmEditFilter
         Dim sActive As String
 
 
-        ' A non-empty value is read as name=param=value:... and must contain "=". For
-        ' "eq=a=1:b=2", sActive is "eq" and trimParams is {"a=1","b=2"}.
+        ' A non-empty value is read as name=param=value:... For "eq=a=1:b=2", sActive is "eq"
+        ' and trimParams is {"a=1","b=2"}. A bare name, as DoSave returns for a filter without
+        ' parameters, is read as that name with none.
         If sDefault <> "" Then
+            If InStr(sDefault, "=") = 0 Then sDefault = sDefault & "="
             Dim qxx As Integer = InStr(sDefault, "=")
             trimParams = Split(Mid(sDefault, qxx + 1, Len(sDefault) - qxx), ":")
             sActive = Mid(sDefault, 1, qxx - 1)
@@ -122,11 +124,13 @@ Public Class frmEditFilter
         Dim index As Integer = 0
 
         For Q As Integer = 0 To UBound(sParams)
-            With sFilterData(Q)
+            ' Filled at the index the entry gets in lbFilters, so the two stay in step.
+            With sFilterData(lbFilters.Items.Count)
                 sList = u.GetCommandStringByName(sName, sParams(Q))
                 sDef = sParams(Q)
                 ' An entry reads head:default:definition\name:default:description\... The text
-                ' before the first colon is ignored, and entries without a colon are not listed.
+                ' before the first colon is ignored, and entries without a colon are not listed and
+                ' leave their slot to the next entry.
                 qx = InStr(sList, ":")
                 If qx > 0 Then
                     lbFilters.Items.Add(sDef)
@@ -202,6 +206,8 @@ Public Class frmEditFilter
 
 
             Dim cControl As Object
+            ' The labels and text boxes are listed before they are removed, to be disposed below.
+            Dim MyLabels = Me.Controls.OfType(Of Control).Where(Function(x) x.Tag = "MYL").ToList
             ' ToList takes a snapshot, so controls can be removed inside the loop.
             For Each cControl In Me.Controls.Cast(Of Control).ToList()
                 ' their tag is "MYL".
@@ -210,7 +216,6 @@ Public Class frmEditFilter
                     Me.Controls.Remove(cControl)
                 End If
             Next
-            Dim MyLabels = Me.Controls.OfType(Of Label).Where(Function(x) x.Tag = "MYL").ToList
             For Each cControl In MyLabels
                 cControl.Dispose()
             Next

@@ -5,15 +5,21 @@ Public Class EditorTests
         NewFolder("configsets.txt", "analysissets.txt")
         Dim fx As clsFFMPeg = Wire()
         Dim bAnalysis As Boolean = True
+        Dim bSaveAs As Boolean = False
         Dim sResult As String = Answer(Function() fx.DoAddOutputSet("FFMpeg", "Process"),
             Pick("Select Script Type", "FFPlay"),
             Enter("New FFPlay Item", "Clip"),
             Dialog("Edit FFPlay Item-Clip", Sub(f)
                                                 bAnalysis = Ctl(Of GroupBox)(f, "gbAnalysis").Visible
+                                                ' Once saved, the new set can be saved under another name.
+                                                Push(f, "bbnSave")
+                                                Ctl(Of TextBox)(f, "edtDesc").Text = "Short"
+                                                bSaveAs = Ctl(Of Button)(f, "bbnSaveAs").Enabled
                                                 SaveAndClose(f)
                                             End Sub))
         Assert.Equal("Update", sResult)
         Assert.False(bAnalysis)
+        Assert.True(bSaveAs)
         fx.SaveStreamData()
         fx = Wire()
         fx.ActiveStream = fx.GetStreamIndexbyName("Clip")
@@ -104,6 +110,9 @@ Public Class EditorTests
             Assert.Contains(sPiece, sScript)
         Next
         Assert.DoesNotContain("matroska -f matroska", sScript)
+        ' A codec of label=value pairs gives the value of the label picked, the last one too.
+        WriteData("commandstrings.txt", "ffmpeg|codec|-vcodec:libx264,Fast=libx264,Small=libx265")
+        Assert.Equal("-vcodec libx265", Answer(Function() Wire().DoCodec(False, "ffmpeg"), Pick("Select Value", "Small")))
     End Sub
 
     <Fact>

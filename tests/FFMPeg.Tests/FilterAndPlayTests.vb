@@ -17,14 +17,21 @@ Public Class FilterAndPlayTests
                                                   Push(f, "bbnSave")
                                               End Sub),
             Reply("Definition of eq", "OK")))
+        ' The catalogue's "null" has no colon, so it is not listed, and eq keeps its own parameters.
         Assert.Equal("eq,hflip", sFilters)
         ' Left to the finalizer, the dialog that owned the Help box crashes Mono at exit.
         Assert.True(fFilter.IsDisposed)
-        Assert.Equal("-vf hflip", Answer(Function() fx.GetFilterValue(False, True, True, "", "", "x"),
+        ' A filter with no parameters comes back as its bare name, and the dialog opens on it.
+        Dim sOpened As String = ""
+        Assert.Equal("-vf hflip", Answer(Function() fx.GetFilterValue(False, True, False, "V", "hflip", "x"),
             Dialog("Filter Definition", Sub(f)
-                                            Ctl(Of ListBox)(f, "lbFilters").SelectedItem = "hflip"
+                                            Dim lb As ListBox = Ctl(Of ListBox)(f, "lbFilters")
+                                            sOpened = lb.SelectedItem
+                                            lb.SelectedItem = "eq"
+                                            lb.SelectedItem = "hflip"
                                             Push(f, "bbnSave")
                                         End Sub)))
+        Assert.Equal("hflip", sOpened)
         Assert.Equal("", Answer(Function() fx.GetFilterValue(False, True, True, "", "", "x"), Reply("Filter Definition", "bbnCancel")))
     End Sub
 

@@ -15,6 +15,8 @@ Public Class OutputSetTests
         Assert.Equal("in1", fx.IdentifierID)
 
         fx.SaveStreamData()
+        ' Saving leaves the sets in memory as they were.
+        Assert.Equal("ffmpeg -y -i ""$FILE$""" & vbCrLf & "-s $Size$ out.mp4", fx.StreamCommand)
         fx = Wire()
         Dim sFields As New List(Of String)
         For n As Integer = 1 To fx.StreamCount

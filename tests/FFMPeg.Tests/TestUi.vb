@@ -19,6 +19,7 @@ Public Module TestUi
         "ffmpeg|codec|-vcodec:libx264,libx264,mpeg4~" &
         "ffmpegformat|Matroska|-f matroska~ffmpegformat|MP4|-f mp4~" &
         "ffmpegother|Bitrate|-b:v=1M~" &
+        "ffmpegvfilter|null|null~" &
         "ffmpegvfilter|eq|eq::Adjusts contrast\contrast:1:Contrast\brightness:0:Brightness~" &
         "ffmpegvfilter|hflip|hflip::Mirrors"
     Public Const sUserStrings As String =
