@@ -40,13 +40,12 @@ Public Class clsFFMPeg
     Dim sCommandOther() As sCommandData
     Dim sCommandFormat() As sCommandData
     Dim sCommandFilter() As sCommandData
-    Dim xIdentifierID As Integer
 
     Dim cPlay As Play.clsPlay
     Dim u As UserStrings.clsUserStrings
     Dim cParse As Parser.ClsParser
     Dim cAnal As Analysis.clsAnalysis
-    Dim nxActiveStream As Integer
+    Dim nActiveStream As Integer
 
     Public Sub New(ByVal cParsein As Parser.ClsParser, ByVal cPlayIn As Play.clsPlay, cAnalin As Analysis.clsAnalysis, ByVal uin As UserStrings.clsUserStrings)
         cPlay = cPlayIn
@@ -64,16 +63,16 @@ Public Class clsFFMPeg
     ''' </summary>
     Public Property ActiveStream As Integer
         Get
-            Return nxActiveStream
+            Return nActiveStream
         End Get
         Set(ByVal value As Integer)
-            nxActiveStream = value
+            nActiveStream = value
         End Set
     End Property
     Public ReadOnly Property StreamName As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).Name
+                Return StreamData(nActiveStream - 1).Name
             Catch
                 Return ""
             End Try
@@ -94,20 +93,20 @@ Public Class clsFFMPeg
     Public Property StreamLocation As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).sLocation
+                Return StreamData(nActiveStream - 1).sLocation
             Catch
                 Return ""
             End Try
         End Get
         Set(ByVal Value As String)
-            If nxActiveStream > 0 Then StreamData(nxActiveStream - 1).sLocation = Value
+            If nActiveStream > 0 Then StreamData(nActiveStream - 1).sLocation = Value
         End Set
     End Property
 
     Public ReadOnly Property StreamOutputCommand As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).OutputCmd
+                Return StreamData(nActiveStream - 1).OutputCmd
             Catch
                 Return ""
             End Try
@@ -117,7 +116,7 @@ Public Class clsFFMPeg
     Public ReadOnly Property AnalysisData As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).AnalysisData
+                Return StreamData(nActiveStream - 1).AnalysisData
             Catch
                 Return ""
             End Try
@@ -127,7 +126,7 @@ Public Class clsFFMPeg
     Public ReadOnly Property StreamDesc As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).Desc
+                Return StreamData(nActiveStream - 1).Desc
             Catch
                 Return ""
             End Try
@@ -136,7 +135,7 @@ Public Class clsFFMPeg
     Public ReadOnly Property StreamCommand As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).Command
+                Return StreamData(nActiveStream - 1).Command
             Catch
                 Return ""
             End Try
@@ -145,7 +144,7 @@ Public Class clsFFMPeg
     Public ReadOnly Property StreamFunction As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).sFunction
+                Return StreamData(nActiveStream - 1).sFunction
             Catch
                 Return ""
             End Try
@@ -155,14 +154,14 @@ Public Class clsFFMPeg
     Public Property StreamType As String
         Get
             Try
-                Return StreamData(nxActiveStream - 1).sType
+                Return StreamData(nActiveStream - 1).sType
             Catch
                 ' False converts to the text "False" here, not to "".
                 Return False
             End Try
         End Get
         Set(ByVal Value As String)
-            If nxActiveStream > 0 Then StreamData(nxActiveStream - 1).sType = Value
+            If nActiveStream > 0 Then StreamData(nActiveStream - 1).sType = Value
         End Set
     End Property
 
@@ -175,7 +174,7 @@ Public Class clsFFMPeg
             End Try
         End Get
         Set(value As String)
-            If nxActiveStream > 0 Then
+            If nActiveStream > 0 Then
                 cCode.InputID = value
             End If
         End Set
@@ -183,9 +182,9 @@ Public Class clsFFMPeg
 
     Public Function LoadStreamData() As Boolean
 
-        Dim n, a As Integer
+        Dim n As Integer
         Dim s() As String
-        Dim n1() As String
+        Dim sFields() As String
 
         On Error GoTo BadLoad
 
@@ -199,22 +198,22 @@ Public Class clsFFMPeg
             ' expanded before the tab split, so a Command can span lines.
             s(N) = s(N).Replace("\\\", vbCrLf)
             If s(N) <> "" Then
-                n1 = Split(s(N), vbTab)
+                sFields = Split(s(N), vbTab)
                 With StreamData(N)
                     ' A non-blank line with fewer than four tab fields throws here. BadLoad then
                     ' returns False with only the earlier entries filled.
-                    .Name = n1(0)
-                    .sFunction = n1(1)
-                    .sType = n1(2)
-                    .Command = n1(3)
+                    .Name = sFields(0)
+                    .sFunction = sFields(1)
+                    .sType = sFields(2)
+                    .Command = sFields(3)
                     .OutputCmd = ""
                     .AnalysisData = ""
                     .Desc = ""
                     .sLocation = "300,300,400,400"
-                    If UBound(n1) > 3 Then
-                        If n1(4) <> "" Then
-                            If Trim(n1(4)) <> "" Then
-                                .sLocation = n1(4)
+                    If UBound(sFields) > 3 Then
+                        If sFields(4) <> "" Then
+                            If Trim(sFields(4)) <> "" Then
+                                .sLocation = sFields(4)
                             Else
                                 .sLocation = "300,300,400,400"
                             End If
@@ -223,20 +222,19 @@ Public Class clsFFMPeg
                             .sLocation = "300,300,400,400"
                         End If
                     End If
-                    If UBound(n1) > 4 Then
-                        .OutputCmd = n1(5)
+                    If UBound(sFields) > 4 Then
+                        .OutputCmd = sFields(5)
                     End If
-                    If UBound(n1) > 5 Then
-                        .AnalysisData = n1(6)
+                    If UBound(sFields) > 5 Then
+                        .AnalysisData = sFields(6)
                     End If
-                    If UBound(n1) > 6 Then
-                        .Desc = n1(7)
+                    If UBound(sFields) > 6 Then
+                        .Desc = sFields(7)
                     End If
                 End With
             End If
         Next
         Return True
-        Exit Function
 BadLoad:
         Return False
     End Function
@@ -404,17 +402,12 @@ BadLoad:
 
         Return sCO
 
-        Exit Function
-
 ' On any error the function value stays Nothing, not the partly built sCO.
 BadLoad:
 
     End Function
 
     Private Function GetCommandByGroup(ByVal cData() As sCommandData, ByVal sType As String) As String
-
-        Dim n, n1 As Integer
-        Dim s As String
 
         GetCommandByGroup = ""
         If IsNothing(cData) = False Then
@@ -446,7 +439,6 @@ BadLoad:
     Private Function GetCommandByName(ByVal s() As sCommandData, ByVal sName As String) As String
 
         Dim n As Integer
-        Dim s1 As String
 
         GetCommandByName = ""
         ' s must not be Nothing, or UBound throws.
@@ -463,11 +455,9 @@ BadLoad:
 
     Public Function GetFilterValue(ByVal bAudio As Boolean, ByVal bAddCmd As Boolean, ByVal bNew As Boolean, ByVal sItemIn As String, sDefault As String, sOutputSet As String) As String
 
-        Dim s1 As String
         Dim f As frmEditFilter
 
         If bNew = False Then
-            bNew = False
             ' When editing, sItemIn selects the switch, for example "V" gives "-vf ". Any switch
             ' other than "-vf " is sent as audio.
             GetFilterValue = "-" & LCase(sItemIn) & "f "
@@ -503,10 +493,7 @@ BadLoad:
 
     Public Function DoAddOutputSet(ByVal sInputType As String, sFunction As String) As String
 
-        Dim s As String
-        Dim n As Integer
         Dim f As frmEditFFMPeg
-
 
         f = New frmEditFFMPeg(sInputType, sFunction, u, cAnal, Me, cParse, cPlay)
         f.sOutputSet = ""
@@ -519,7 +506,6 @@ BadLoad:
 
     Public Function DoEditOutputSet(ByVal sInputType As String, sFunction As String, ByVal sItem As String) As String
 
-        Dim n As Integer
         Dim f As frmEditFFMPeg
 
         If sItem <> "" Then
@@ -536,9 +522,7 @@ BadLoad:
     End Function
     Public Function DoDeleteOutputSet(ByVal sStreamItem As String) As Boolean
 
-
         Dim n As Integer
-        Dim b As Boolean
 
         n = GetStreamIndexbyName(sStreamItem)
         If n > 0 Then
@@ -551,22 +535,17 @@ BadLoad:
     End Function
     Public Function GetFFMPegData(ByVal cf As Parser.ClsParser.Input, ByVal myAddress As String) As String
 
-        Dim s, x1 As String
-        Dim n, N1, a As Integer
+        Dim sInput As String
 
         GetFFMPegData = ""
-        x1 = cf.SSHInput
-        If x1 <> "None" And x1 <> "" Then
+        sInput = cf.SSHInput
+        If sInput <> "None" And sInput <> "" Then
 
             ' Changes ActiveStream as a side effect. An unknown name sets it to 0, which yields
             ' "".
-            ActiveStream = GetStreamIndexbyName(cf.SSHInput)
-            x1 = StreamCommand
-            s = cParse.ReplaceProsigns(x1)
-            GetFFMPegData = s
+            ActiveStream = GetStreamIndexbyName(sInput)
+            GetFFMPegData = cParse.ReplaceProsigns(StreamCommand)
         End If
-        Exit Function
-
 
     End Function
 
@@ -650,7 +629,6 @@ BadLoad:
 
         Dim s As String
         Dim s1 As String
-        Dim sCMD() As sCommandData
 
         DoFilter = ""
         s = u.GetUserStringItemsbyType(ssType)
@@ -666,7 +644,6 @@ BadLoad:
 
         Dim s As String
         Dim s1 As String
-        Dim sCMD() As sCommandData
 
         DoFormat = ""
         ' Loaded once. Later calls reuse the cache whatever sstype is passed.
@@ -701,7 +678,6 @@ BadLoad:
 
     Public Function DoOther(ByVal bMultiple As Boolean, ByVal ssType As String) As String
 
-        Dim f As frmGetList
         Dim s As String
         Dim s1 As String
 
