@@ -60,7 +60,7 @@ Public Class frmEditFilter
         Me.Close()
     End Sub
     Private Sub DoSave()
-        cCode.sParam = CType(lbFilters.SelectedItem, String)
+        cCode.sParam = lbFilters.SelectedItem
         If bControlsActive Then
             Dim sx As String = ""
             For X = 0 To UBound(eControls)
@@ -85,11 +85,11 @@ Public Class frmEditFilter
         DoExit()
     End Sub
     Sub DoShowFilters(ByVal sDefault As String)
-        Dim sParams() As String
-        Dim qParams() As String
-        Dim sName As String
+        Dim sNames() As String
+        Dim sFields() As String
+        Dim sType As String
         Dim sList As String
-        Dim sDef As String
+        Dim sFilter As String
         Dim Param() As String
         Dim trimParams() As String
         Dim sActive As String
@@ -100,9 +100,9 @@ Public Class frmEditFilter
         ' parameters, is read as that name with none.
         If sDefault <> "" Then
             If InStr(sDefault, "=") = 0 Then sDefault = sDefault & "="
-            Dim qxx As Integer = InStr(sDefault, "=")
-            trimParams = Split(Mid(sDefault, qxx + 1, Len(sDefault) - qxx), ":")
-            sActive = Mid(sDefault, 1, qxx - 1)
+            Dim nEqual As Integer = InStr(sDefault, "=")
+            trimParams = Split(Mid(sDefault, nEqual + 1, Len(sDefault) - nEqual), ":")
+            sActive = Mid(sDefault, 1, nEqual - 1)
 
         Else
             ' With no current filter, sActive stays empty and the first entry is selected.
@@ -111,50 +111,50 @@ Public Class frmEditFilter
             sActive = ""
         End If
         If bFilterType Then
-            sName = "ffmpegvfilter"
+            sType = "ffmpegvfilter"
         Else
-            sName = "ffmpegafilter"
+            sType = "ffmpegafilter"
         End If
-        sList = u.GetCommandStringItemsByType(sName)
-        sParams = Split(sList, ",")
-        ReDim sFilterData(UBound(sParams))
+        sList = u.GetCommandStringItemsByType(sType)
+        sNames = Split(sList, ",")
+        ReDim sFilterData(UBound(sNames))
 
         lbFilters.Items.Clear()
-        Dim qx As Integer
+        Dim nColon As Integer
         Dim index As Integer = 0
 
-        For Q As Integer = 0 To UBound(sParams)
+        For Q As Integer = 0 To UBound(sNames)
             ' Filled at the index the entry gets in lbFilters, so the two stay in step.
             With sFilterData(lbFilters.Items.Count)
-                sList = u.GetCommandStringByName(sName, sParams(Q))
-                sDef = sParams(Q)
+                sList = u.GetCommandStringByName(sType, sNames(Q))
+                sFilter = sNames(Q)
                 ' An entry reads head:default:definition\name:default:description\... The text
                 ' before the first colon is ignored, and entries without a colon are not listed and
                 ' leave their slot to the next entry.
-                qx = InStr(sList, ":")
-                If qx > 0 Then
-                    lbFilters.Items.Add(sDef)
-                    If sDef = sActive Then
+                nColon = InStr(sList, ":")
+                If nColon > 0 Then
+                    lbFilters.Items.Add(sFilter)
+                    If sFilter = sActive Then
                         index = lbFilters.Items.Count - 1
                     End If
 
-                    Dim QQ As Integer = InStr(qx + 1, sList, ":")
-                    If QQ > (qx) Then
+                    Dim nPos As Integer = InStr(nColon + 1, sList, ":")
+                    If nPos > (nColon) Then
 
-                        If QQ = (qx + 1) Then
+                        If nPos = (nColon + 1) Then
                             .sDefault = ""
                         Else
-                            ' For "x:5:text", qx is 2 and QQ is 4, so the default is "5".
-                            .sDefault = Mid$(sList, qx + 1, QQ - qx - 1)
+                            ' For "x:5:text", nColon is 2 and nPos is 4, so the default is "5".
+                            .sDefault = Mid$(sList, nColon + 1, nPos - nColon - 1)
                         End If
 
-                        Dim QR As Integer = InStr(QQ + 1, sList, "\")
-                        If QR = 0 Then
-                            .sDefine = Mid$(sList, QQ + 1, Len(sList) - QQ)
+                        Dim nSlash As Integer = InStr(nPos + 1, sList, "\")
+                        If nSlash = 0 Then
+                            .sDefine = Mid$(sList, nPos + 1, Len(sList) - nPos)
                         Else
 
-                            .sDefine = Mid$(sList, QQ + 1, QR - QQ - 1)
-                            Param = Split(Mid$(sList, QR + 1, Len(sList) - QR), "\")
+                            .sDefine = Mid$(sList, nPos + 1, nSlash - nPos - 1)
+                            Param = Split(Mid$(sList, nSlash + 1, Len(sList) - nSlash), "\")
                             bDefine = True
                             ReDim .sParams(UBound(Param))
                             ReDim .sParamsDefine(UBound(Param))
@@ -162,13 +162,13 @@ Public Class frmEditFilter
                             Dim I As Integer
                             I = 0
                             While I <= UBound(Param)
-                                qParams = Split(Param(I), ":")
+                                sFields = Split(Param(I), ":")
                                 ' Parameter entries with fewer than three fields leave their slots
                                 ' as Nothing.
-                                If UBound(qParams) > 1 Then
-                                    .sParams(I) = qParams(0)
-                                    .sParamsDefault(I) = qParams(1)
-                                    .sParamsDefine(I) = qParams(2)
+                                If UBound(sFields) > 1 Then
+                                    .sParams(I) = sFields(0)
+                                    .sParamsDefault(I) = sFields(1)
+                                    .sParamsDefine(I) = sFields(2)
                                 End If
                                 I = I + 1
                             End While
@@ -176,12 +176,12 @@ Public Class frmEditFilter
                             ' of parameters with the same name.
                             If sDefault <> "" Then
                                 For I = 0 To UBound(trimParams)
-                                    QQ = InStr(trimParams(I), "=")
-                                    If QQ > 0 Then
+                                    nPos = InStr(trimParams(I), "=")
+                                    If nPos > 0 Then
 
                                         For J As Integer = 0 To UBound(.sParams)
-                                            If Mid$(trimParams(I), 1, QQ - 1) = .sParams(J) Then
-                                                .sParamsDefault(J) = Mid$(trimParams(I), QQ + 1, Len(trimParams(I)) - QQ)
+                                            If Mid$(trimParams(I), 1, nPos - 1) = .sParams(J) Then
+                                                .sParamsDefault(J) = Mid$(trimParams(I), nPos + 1, Len(trimParams(I)) - nPos)
                                                 Exit For
                                             End If
                                         Next J
@@ -229,32 +229,32 @@ Public Class frmEditFilter
                 ReDim eControls(.sParams.Count - 1)
                 For Q As Integer = 0 To .sParams.Count - 1
 
-                    Dim Question As New Label
-                    Question.Top = nTop
-                    Question.Text = .sParams(Q)
-                    Question.Left = nLeft
-                    Question.Height = 22
-                    Question.Tag = "MYL"
-                    ToolTip1.SetToolTip(Question, .sParamsDefine(Q) & " ")
+                    Dim lblParam As New Label
+                    lblParam.Top = nTop
+                    lblParam.Text = .sParams(Q)
+                    lblParam.Left = nLeft
+                    lblParam.Height = 22
+                    lblParam.Tag = "MYL"
+                    ToolTip1.SetToolTip(lblParam, .sParamsDefine(Q) & " ")
 
-                    Me.Controls.Add(Question)
-                    Question.BringToFront()
-                    Dim TextBox2 As New TextBox
-                    TextBox2.Top = nTop
+                    Me.Controls.Add(lblParam)
+                    lblParam.BringToFront()
+                    Dim txtParam As New TextBox
+                    txtParam.Top = nTop
                     ' Each box sits 70 px right of its label. Rows are 24 px apart, and the form
                     ' grows to fit them.
-                    TextBox2.Left = nLeft + 70
-                    TextBox2.Height = 22
-                    TextBox2.Text = .sParamsDefault(Q)
-                    TextBox2.Tag = "MYL"
+                    txtParam.Left = nLeft + 70
+                    txtParam.Height = 22
+                    txtParam.Text = .sParamsDefault(Q)
+                    txtParam.Tag = "MYL"
                     ' Clicking a box, not changing its text, counts as an edit.
-                    AddHandler TextBox2.Click, AddressOf EditChange
+                    AddHandler txtParam.Click, AddressOf EditChange
 
-                    ToolTip1.SetToolTip(TextBox2, .sParamsDefine(Q) & " ")
+                    ToolTip1.SetToolTip(txtParam, .sParamsDefine(Q) & " ")
 
-                    eControls(Q) = TextBox2
-                    Me.Controls.Add(TextBox2)
-                    TextBox2.BringToFront()
+                    eControls(Q) = txtParam
+                    Me.Controls.Add(txtParam)
+                    txtParam.BringToFront()
                     nTop = nTop + 24
                     bControlsActive = True
 
@@ -302,7 +302,7 @@ Public Class frmEditFilter
     Private Sub lbFilters_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbFilters.SelectedIndexChanged
         ' Confirmation is asked only when a box was clicked since the last selection.
         If bbnSave.Enabled And bDataUpdated Then
-            Dim rx = cParse.MyMsgBox("Do You wish to Continue and Lose Changes?", CStr(4), MessageBoxButtons.OKCancel)
+            Dim rx = cParse.MyMsgBox("Do You wish to Continue and Lose Changes?", "4", MessageBoxButtons.OKCancel)
             If rx = System.Windows.Forms.DialogResult.No Then
 
                 Exit Sub
