@@ -61,10 +61,10 @@ Public Class frmEditFFMPeg
         ' name closes the form.
         If sOutputSet = "" Then
             bbnSave.Enabled = False
-            Dim TempStr As String = u.GetSystemCommandByName("ScriptTypes")
+            Dim sScriptType As String = u.GetSystemCommandByName("ScriptTypes")
             ' An empty result from the list keeps the type passed to the constructor.
-            If TempStr <> "" Then TempStr = cParse.GetListData(False, TempStr, MyType, "Select Script Type for new Item", True, ",", False)
-            If TempStr <> "" Then MyType = TempStr
+            If sScriptType <> "" Then sScriptType = cParse.GetListData(False, sScriptType, MyType, "Select Script Type for new Item", True, ",", False)
+            If sScriptType <> "" Then MyType = sScriptType
             sOutputSet = InputBox("Please Enter Name for New " + MyType + " Item.", "New " + MyType + " Item")
             If sOutputSet = "" Then
                 DoExit()
@@ -230,7 +230,6 @@ Public Class frmEditFFMPeg
         DoUpdateItem = False
         Dim sText As String
         Dim sTemp As String
-        Dim i As Integer
         Dim nPos As Integer
 
         On Error GoTo ErrorHandler
@@ -270,7 +269,7 @@ ErrorHandler:
             Case "Prosign"
                 sScript = fx.DoProsign(False)
                 ' A prosign containing FILE is wrapped in double quotes.
-                If InStr(sScript, "FILE") > 0 Then sScript = Chr(34) + sScript + Chr(34)
+                If InStr(sScript, "FILE") > 0 Then sScript = ControlChars.Quote + sScript + ControlChars.Quote
             Case "Format"
                 sScript = fx.DoFormat(False, sScriptClass + "format")
             Case "Audio Filter"
@@ -354,7 +353,7 @@ ErrorHandler:
         MyFunction = lbFunctions.SelectedItem
         ' RichTextBox text may use bare LF line breaks (CRLF under Mono), so only bare ones are
         ' widened to CRLF before storing.
-        SData = SData.Replace(Chr(13) + Chr(10), Chr(10)).Replace(Chr(10), Chr(13) + Chr(10))
+        SData = SData.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
         Dim sOut As String = ""
         Dim sAnal As String
         ' The selected layouts are joined with commas and "None" is dropped, so "None","A","B" is
