@@ -9,7 +9,7 @@ Namespace Analysis
 
         Public Sub New()
             For Each sLine As String In Split(cCode.LoadFileStream("analysissets.txt"), vbLf)
-                sLine = Split(sLine.TrimEnd(Chr(13)), vbTab)(0)
+                sLine = Split(sLine.TrimEnd(ControlChars.Cr), vbTab)(0)
                 If Trim(sLine) <> "" Then sSets.Add(sLine)
             Next
         End Sub

@@ -26,10 +26,10 @@ Namespace UserStrings
             Dim sItems As New List(Of StringItemType)
             Dim s() As String
             For Each sLine As String In Split(cCode.LoadFileStream(sFile), vbLf)
-                sLine = sLine.TrimEnd(Chr(13))
+                sLine = sLine.TrimEnd(ControlChars.Cr)
                 If Trim(sLine) <> "" Then
                     ' Only the first two tabs split, so a Text may hold tabs of its own.
-                    s = sLine.Split(New Char() {Chr(9)}, 3)
+                    s = sLine.Split(New Char() {ControlChars.Tab}, 3)
                     Dim sItem As New StringItemType
                     sItem.sType = s(0)
                     sItem.Name = If(UBound(s) > 0, s(1), "")
