@@ -611,12 +611,10 @@ BadLoad:
                     If n > 0 Then
                         ' The last pair has no comma after it, so one is added for the search.
                         n1 = InStr(n, s & ",", ",")
-                        If n1 > 0 Then
-                            n2 = Len(s2) + 1
-                            ' For pairs "Fast=x1,Slow=x2", picking "Fast" gives n=1, n1=8, n2=5,
-                            ' and Mid(s,6,2) returns "x1".
-                            s2 = Mid(s, n + n2, n1 - n - n2)
-                        End If
+                        n2 = Len(s2) + 1
+                        ' For pairs "Fast=x1,Slow=x2", picking "Fast" gives n=1, n1=8, n2=5,
+                        ' and Mid(s,6,2) returns "x1".
+                        s2 = Mid(s, n + n2, n1 - n - n2)
                     End If
 
                 End If

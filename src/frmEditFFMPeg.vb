@@ -379,7 +379,6 @@ ErrorHandler:
         ' An empty or cancelled name leaves the item and its name unchanged.
         Dim sNew As String = InputBox("Enter Name for new Script item.", "Script Rename")
         If sNew <> "" Then
-            bNew = True
             sOutputSet = sNew
             DoSave()
             Me.Text = "Edit " + MyType + " Item-" + sOutputSet

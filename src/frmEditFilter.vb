@@ -206,17 +206,11 @@ Public Class frmEditFilter
 
 
             Dim cControl As Object
-            ' The labels and text boxes are listed before they are removed, to be disposed below.
+            ' The labels and text boxes, tagged "MYL". ToList takes a snapshot, so they can be
+            ' removed from the form inside the loop.
             Dim MyLabels = Me.Controls.OfType(Of Control).Where(Function(x) x.Tag = "MYL").ToList
-            ' ToList takes a snapshot, so controls can be removed inside the loop.
-            For Each cControl In Me.Controls.Cast(Of Control).ToList()
-                ' their tag is "MYL".
-                If cControl.tag = "MYL" Then
-                    ' remove it from the form.
-                    Me.Controls.Remove(cControl)
-                End If
-            Next
             For Each cControl In MyLabels
+                Me.Controls.Remove(cControl)
                 cControl.Dispose()
             Next
         End If
